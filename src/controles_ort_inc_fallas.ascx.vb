@@ -135,7 +135,7 @@ Public Class controles_ort_inc_fallas
 
         lbl_mensaje.Text = Reporte.f_str_guardarFallas(f_intV_listaFallas, New ort_programacion(m_int_programacion, web.f_int_usuarioActual), m_dtt_eventos)
 
-        If lbl_mensaje.Text <> "" Then
+        If lbl_mensaje.Text = "" Then
             lbl_mensaje.Text = web.f_str_textoDesdeArchivoRecurso("res_mensajes", "actualizacionSatisfactoria")
         Else
             lbl_mensaje.Visible = True

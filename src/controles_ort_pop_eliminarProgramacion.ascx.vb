@@ -14,9 +14,8 @@ Public Class controles_ort_pop_eliminarProgramacion
 
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        ' Grid rows come back from view state on postback, so this setup runs only while the grid
-        ' is empty and doesn't overwrite the user's filters once results are shown.
-        If grv_programacion.Rows.Count = 0 Then
+        ' This setup runs when the pop-up opens; on postback it would overwrite the user's filters.
+        If Not IsPostBack Then
             ' " 1 = 1" puts no restriction on the technician list.
             bus_tecnico.a_str_filtros = " 1 = 1"
             bus_tecnico.s_enlazar()
@@ -92,14 +91,14 @@ Public Class controles_ort_pop_eliminarProgramacion
             strFiltro += "and id_usuario in (" & bus_tecnico.ValorSeleccionado & ") "
         End If
 
-        If fecFechaIni.FechaSeleccionada.ToString <> "" Then
+        If fecFechaFin.FechaSeleccionada.ToString <> "" Then
             ' This is an overlap test: a schedule matches if it starts by the range end and ends
             ' on or after the range start. Style 103 is dd/mm/yyyy, which matches the Format
             ' string.
             strFiltro += "and desde_fh<=convert(smalldatetime,'" + Format(fecFechaFin.FechaSeleccionada, "dd/MM/yyyy") + "',103) "
         End If
 
-        If fecFechaFin.FechaSeleccionada.ToString <> "" Then
+        If fecFechaIni.FechaSeleccionada.ToString <> "" Then
             strFiltro += "and hasta_fh>=convert(smalldatetime,'" + Format(fecFechaIni.FechaSeleccionada, "dd/MM/yyyy") + "',103) "
         End If
 

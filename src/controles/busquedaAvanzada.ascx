@@ -1,0 +1,2 @@
+<%@ Control Language="vb" Inherits="samm_controles.controles_busquedaAvanzada" %>
+<asp:DropDownList ID="ddl_valor" runat="server" />
