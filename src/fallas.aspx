@@ -8,4 +8,4 @@
         End If
     End Sub
 </script>
-<html><body><form runat="server"><uc:fallas ID="fallas" runat="server" /></form></body></html>
+<html><head><meta charset="utf-8" /></head><body><form runat="server"><uc:fallas ID="fallas" runat="server" /></form></body></html>

@@ -5,5 +5,5 @@
         If Not IsPostBack Then componente.s_establecerParametro(Request("parametro"))
     End Sub
 </script>
-<html><head><title><%= a_str_parametro %></title></head>
+<html><head><meta charset="utf-8" /><title><%= a_str_parametro %></title></head>
 <body><form runat="server"><uc:eliminar ID="componente" runat="server" /></form></body></html>
