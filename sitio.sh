@@ -4,7 +4,7 @@
 set -e
 cd "$(dirname "$0")"
 R=$PWD P=${PUERTO:-8088} F=${PUERTO_FASTCGI:-9088} T=$(mktemp -d)
-command -v fastcgi-mono-server4 nginx pg_ctlcluster >/dev/null || {
+command -v fastcgi-mono-server4 >/dev/null && command -v nginx >/dev/null && command -v pg_ctlcluster >/dev/null || {
   apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq mono-fastcgi-server4 nginx postgresql >/dev/null; }
 pg_ctlcluster 15 main start 2>/dev/null || true
 su postgres -c "psql -qc \"create role samm login password 'samm'\"" 2>/dev/null || true

@@ -82,7 +82,7 @@ Public Class controles_ort_pop_eliminarProgramacion
 
     ''' <summary>
     ''' Each clause starts with "and ", and Substring(3) strips the first one, e.g. "and id_usuario
-    ''' in (5) and ..." becomes "id_usuario in (5) and ...".
+    ''' in (5) and ..." becomes "id_usuario in (5) and ...". With no clause, " 1 = 1" puts no restriction.
     ''' </summary>
     Public Function s_filtro() As String
         Dim strFiltro As String = ""
@@ -102,6 +102,7 @@ Public Class controles_ort_pop_eliminarProgramacion
             strFiltro += "and hasta_fh>=convert(smalldatetime,'" + Format(fecFechaIni.FechaSeleccionada, "dd/MM/yyyy") + "',103) "
         End If
 
+        If strFiltro = "" Then Return " 1 = 1"
         Return strFiltro.Substring(3)
     End Function
 

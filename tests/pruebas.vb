@@ -80,6 +80,9 @@ Public Class pruebas_eliminarProgramacion
         Equal("", nav.f_str_fila(1))
         nav.s_pulsar(c_str_aceptar, "componente$bus_tecnico$ddl_valor=3")
         DoesNotContain("_lblId", nav.a_str_html)
+        nav.s_pulsar(c_str_aceptar, "componente$bus_tecnico$ddl_valor=0", c_str_desde, c_str_hasta)
+        NotEqual("", nav.f_str_fila(1))
+        NotEqual("", nav.f_str_fila(4))
     End Sub
 
     <Fact>
