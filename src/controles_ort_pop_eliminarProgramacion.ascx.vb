@@ -69,8 +69,7 @@ Public Class controles_ort_pop_eliminarProgramacion
             If grv_programacion.Rows.Count > 0 Then
                 ' The header row is rebuilt on each DataBind, so the select-all handler has to be
                 ' set again with the current ClientID and row count.
-                Dim obj As System.Web.UI.AttributeCollection = DirectCast(grv_programacion.HeaderRow.FindControl("chb_habilitarT"), CheckBox).Attributes
-                obj.Item("onclick") = "javascript:habilitarTodos(this,'" & grv_programacion.ClientID & "'," & grv_programacion.Rows.Count & ");"
+                DirectCast(grv_programacion.HeaderRow.FindControl("chb_habilitarT"), CheckBox).Attributes("onclick") = "javascript:habilitarTodos(this,'" & grv_programacion.ClientID & "'," & grv_programacion.Rows.Count & ");"
             End If
         Else
             With grv_programacion
