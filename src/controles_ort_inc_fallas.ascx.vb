@@ -122,13 +122,13 @@ Public Class controles_ort_inc_fallas
     ''' Returns the checked failure ids in tree order, or an empty array when none are checked.
     ''' </summary>
     Public Function f_intV_listaFallas() As Integer()
-        Dim v_lst_list As ArrayList = New ArrayList()
+        Dim lst_fallas As ArrayList = New ArrayList()
         For Each trn_nodo As TreeNode In trv_fallas.Nodes
             If trn_nodo.Checked Then
-                v_lst_list.Add(CInt(trn_nodo.Value))
+                lst_fallas.Add(CInt(trn_nodo.Value))
             End If
         Next
-        Return CType(v_lst_list.ToArray(GetType(Integer)), Integer())
+        Return CType(lst_fallas.ToArray(GetType(Integer)), Integer())
     End Function
 
     Private Sub s_guardar()
