@@ -7,9 +7,9 @@ Public Class controles_ort_pop_eliminarProgramacion
     ''' <summary>
     ''' Also copies the parameter onto a_obj_pop, besides the base handling.
     ''' </summary>
-    Public Overrides Sub s_establecerParametro(ByVal p_str As String)
-        MyBase.s_establecerParametro(p_str)
-        a_obj_pop.a_str_parametro = p_str
+    Public Overrides Sub s_establecerParametro(ByVal p_str_parametro As String)
+        MyBase.s_establecerParametro(p_str_parametro)
+        a_obj_pop.a_str_parametro = p_str_parametro
     End Sub
 
 

@@ -24,8 +24,8 @@ Namespace Global.samm_web
             End Get
         End Property
 
-        Public Overridable Sub s_establecerParametro(ByVal p_str As String)
-            a_str_parametro = p_str
+        Public Overridable Sub s_establecerParametro(ByVal p_str_parametro As String)
+            a_str_parametro = p_str_parametro
         End Sub
     End Class
 
