@@ -51,7 +51,7 @@ Public Class controles_ort_pop_eliminarProgramacion
         Dim dtt_datos As DataTable
         ' Only active schedules with no cancellation reason are listed, so closed or deactivated
         ' rows drop out on reload.
-        dtt_datos = samm_datos.ort_programacion.f_dttort_programaciones(s_filtro() & " and active = 1 and id_motivoCancelacion = 0", "", "", web.f_str_empresaActual)
+        dtt_datos = samm_datos.ort_programacion.f_dttort_programaciones(f_str_filtro() & " and active = 1 and id_motivoCancelacion = 0", "", "", web.f_str_empresaActual)
 
         If dtt_datos.Rows.Count > 0 Then
             contenido_grilla.Attributes.Add("style", "overflow: scroll;height: 400px;width: 100%;")
@@ -83,7 +83,7 @@ Public Class controles_ort_pop_eliminarProgramacion
     ''' Each clause starts with "and ", and Substring(3) strips the first one, e.g. "and id_usuario
     ''' in (5) and ..." becomes "id_usuario in (5) and ...". With no clause, " 1 = 1" puts no restriction.
     ''' </summary>
-    Public Function s_filtro() As String
+    Public Function f_str_filtro() As String
         Dim strFiltro As String = ""
 
         If bus_tecnico.ValorSeleccionado > 0 Then
